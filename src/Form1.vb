@@ -273,7 +273,8 @@ Public Class Form1
 
 		Dim myData As New ProcessStartInfo
 		myData.FileName = "IExplore.exe"
-		myData.Arguments = strRf1
+		' Quoted, so that Mono, which splits the arguments as a shell does, keeps a backslash.
+		myData.Arguments = Chr(34) + strRf1 + Chr(34)
 		myData.WindowStyle = ProcessWindowStyle.Normal
 
 		Process.Start(myData)

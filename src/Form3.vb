@@ -1,0 +1,8 @@
+Public Class Form3
+
+	Public Sub New()
+		MyBase.New()
+		InitializeComponent()
+	End Sub
+
+End Class
