@@ -9,6 +9,10 @@ Public Class FormTests
 		Return list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(index).Text).ToArray()
 	End Function
 
+	Private Shared Function ImageFiles() As IEnumerable(Of String)
+		Return Directory.GetFiles("drug_info_img").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f)
+	End Function
+
 	<Fact>
 	Public Sub Start_ShowsProgressThenEmptyMainWindow()
 		Using d As New Driver
@@ -90,7 +94,7 @@ Public Class FormTests
 			Assert.Equal({1}, list.SelectedIndices.Cast(Of Integer)())
 			Assert.Equal("【" + ChosenB + "】と同じ成分・薬効の医薬品　検索結果::4件", d.Ctl(Of Label)("Label1").Text)
 			Assert.Equal(4, list.SmallImageList.Images.Count)
-			Assert.Equal({"620000101.gif", "620000102.gif", "620000103.gif", "620000104.gif"}, Directory.GetFiles("drug_info_img").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+			Assert.Equal({"620000101.gif", "620000102.gif", "620000103.gif", "620000104.gif"}, ImageFiles())
 		End Using
 	End Sub
 
@@ -180,7 +184,7 @@ Public Class FormTests
 			d.Open()
 			d.Choose(ChosenB)
 			d.Choose("ロキソプロフェンＮａ錠６０ｍｇ「Ａ」")
-			Assert.Equal({"620000201.gif", "620000202.gif"}, Directory.GetFiles("drug_info_img").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+			Assert.Equal({"620000201.gif", "620000202.gif"}, ImageFiles())
 			d.Ctl(Of Button)("Button3").PerformClick()
 			Assert.True(d.Form.IsDisposed)
 			Assert.Empty(Directory.GetFiles("drug_info_img"))
