@@ -232,6 +232,8 @@ Public Class Form1
 			newQR.EncodeData(1, 0, False, 1, 1, geturl, fPath, True, 1, 1)
 		Catch ex As Exception
 			Console.WriteLine(ex.Message)
+			' The list can't be built without the picture, so ListRow_Add reports it.
+			Throw
 		End Try
 
 	End Sub
@@ -307,7 +309,7 @@ Public Class Form1
 			' The first 9 characters of F32 are the match key for products with the same
 			' ingredient and effect. F32 must be at least 9 characters long.
 			strcodeSl = strcodeSl.Substring(0, 9)
-			myDv1.RowFilter = "F32 Like '%" + strcodeSl + "%'"
+			myDv1.RowFilter = "F32 Like '" + strcodeSl + "%'"
 			' F12sb was cast with CDbl in the query, so this sorts by price value, cheapest first,
 			' not as text.
 			myDv1.Sort = "F12sb"
@@ -404,6 +406,11 @@ Public Class Form1
 
 		Catch ex As Exception
 			Console.WriteLine(ex.Message)
+			' No half-built list, and an empty report in place of the last search's.
+			ListView1.Items.Clear()
+			Label1.Text = ""
+			File.Create(exePath + "\drug_info.html").Close()
+			MsgBox(ex.Message, MsgBoxStyle.Exclamation, "一覧を作成できません")
 		End Try
 
 	End Sub
