@@ -47,16 +47,16 @@ Public Class Form1
 			.Text = "単位"
 			.TextAlign = HorizontalAlignment.Left
 		End With
-		With cdiff
+		With cMoney
 			.Text = "薬価"
 			.TextAlign = HorizontalAlignment.Left
 		End With
-		With cMoney
+		With cdiff
 			.Text = "差額"
 			.TextAlign = HorizontalAlignment.Left
 		End With
 
-		Me.ListView1.Columns.AddRange(New ColumnHeader() {cQR, cId, cName, cTan, cdiff, cMoney})
+		Me.ListView1.Columns.AddRange(New ColumnHeader() {cQR, cId, cName, cTan, cMoney, cdiff})
 
 	End Sub
 
