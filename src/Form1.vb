@@ -13,7 +13,7 @@ Public Class Form1
 		InitializeComponent()
 	End Sub
 
-	' ライスト列作成
+	' リスト列作成
 	Private cQR, cId, cName, cTan, cMoney, cdiff As ColumnHeader
 	Private Sub ListV_Add()
 
@@ -122,7 +122,7 @@ Public Class Form1
 		WF.ProgressMsg = "データ読み込み中 … … … …"
 		System.Windows.Forms.Application.DoEvents()
 
-		' ライスト列作成
+		' リスト列作成
 		ListV_Add()
 		imgL.ImageSize = New System.Drawing.Size(41, 41)
 		ListView1.SmallImageList = imgL
@@ -292,7 +292,7 @@ Public Class Form1
 		End If
 	End Sub
 
-	' ライスト行作成
+	' リスト行作成
 	Private exePath As String
 	Private Sub ListRow_Add()
 
