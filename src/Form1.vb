@@ -86,7 +86,7 @@ Public Class Form1
 
 		' The text driver treats the folder as the database and y.csv as a table. With HDR=No,
 		' columns are named F1, F2 and so on.
-		myCon.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + exePath + "\;Extended Properties=" + Chr(34) + "text;HDR=No;FMT=Delimited" + Chr(34)
+		myCon.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + exePath + "\;Extended Properties=" + ControlChars.Quote + "text;HDR=No;FMT=Delimited" + ControlChars.Quote
 
 		With myCom
 			.CommandText = "SELECT F3, F5, F10, CDbl([f12]) AS F12sb, F32 FROM y.csv"
@@ -276,7 +276,7 @@ Public Class Form1
 		Dim myData As New ProcessStartInfo
 		myData.FileName = "IExplore.exe"
 		' Quoted, so that Mono, which splits the arguments as a shell does, keeps a backslash.
-		myData.Arguments = Chr(34) + strRf1 + Chr(34)
+		myData.Arguments = ControlChars.Quote + strRf1 + ControlChars.Quote
 		myData.WindowStyle = ProcessWindowStyle.Normal
 
 		Process.Start(myData)
@@ -286,7 +286,7 @@ Public Class Form1
 	' Enterキーの次の動作
 	Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
 		' Handling Enter stops the key reaching the box, and focus moves to the search button.
-		If e.KeyChar = Chr(13) Then '13= Enter key
+		If e.KeyChar = ControlChars.Cr Then
 			e.Handled = True
 			Button1.Focus()
 		End If

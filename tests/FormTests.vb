@@ -52,7 +52,7 @@ Public Class FormTests
 			box.Text = "前の語"
 			Driver.Raise(box, "OnEnter", EventArgs.Empty)
 			Assert.Equal("", box.Text)
-			Dim enter As New KeyPressEventArgs(Chr(13))
+			Dim enter As New KeyPressEventArgs(ControlChars.Cr)
 			Driver.Raise(box, "OnKeyPress", enter)
 			Assert.True(enter.Handled)
 			Assert.Same(d.Ctl(Of Button)("Button1"), d.Form.ActiveControl)
