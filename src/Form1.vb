@@ -67,7 +67,7 @@ Public Class Form1
 	Private Sub Form1_Load(ByVal sender As System.Object, _
 				ByVal e As System.EventArgs) Handles MyBase.Load
 
-		Dim WF As Object
+		Dim WF As Form2
 		WF = New Form2
 		WF.Show()
 		WF.Refresh()
@@ -461,7 +461,7 @@ Public Class Form1
 	End Sub
 
 	Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
-		Dim WF3 As Object
+		Dim WF3 As Form3
 		WF3 = New Form3
 		WF3.ShowDialog()
 	End Sub
