@@ -113,7 +113,7 @@ Public Class Form1
 		System.Windows.Forms.Application.DoEvents()
 
 		'表示行制御用
-		myDv0.RowFilter = False
+		myDv0.RowFilter = "False"
 		'ListView用
 		myDa.Fill(myDs1)
 		myDv1 = myDs1.Tables(0).DefaultView
@@ -140,7 +140,7 @@ Public Class Form1
 
 		Strword = TextBox1.Text
 		If Strword = "" Then
-			myDv0.RowFilter = False
+			myDv0.RowFilter = "False"
 		Else
 			' Doubling quotes escapes them in the filter, and % on both sides matches any part of
 			' the name.
