@@ -74,10 +74,8 @@ Public Class Form1
 
 		exePath = Directory.GetCurrentDirectory()
 		'-------------------------------------------
-		Dim sr As FileStream
 		' This leaves an empty report to open if printing is chosen before any search.
-		sr = File.Create(exePath + "\drug_info.html")
-		sr.Close()
+		File.Create(exePath + "\drug_info.html").Close()
 
 		'-------------------------------------------
 		Dim myCon As New OleDbConnection
