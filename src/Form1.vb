@@ -153,7 +153,7 @@ Public Class Form1
 
 	' 薬価の差額
 	Private Function Diff_Add(ByVal i As Integer, ByVal douS As Single) As String
-		Dim dfPer As String '％表示
+		Dim dfSign As String '符号
 		Dim dfDouE As Single '差額
 		Dim dfAtaS As Integer '円
 		Dim dfAtaC As Integer '銭
@@ -167,12 +167,12 @@ Public Class Form1
 		' Rounding to two decimals keeps the 銭 part whole after the ×100 below.
 		dfDouE = Format(dfDouE, "0.00")
 		If dfDouE < 0 Then
-			dfPer = "＋"
+			dfSign = "＋"
 			Me.ListView1.Items(i).ForeColor = Color.Gray
 		ElseIf dfDouE > 0 Then
-			dfPer = "－"
+			dfSign = "－"
 		Else
-			dfPer = "±0"
+			dfSign = "±0"
 			Me.ListView1.Items(i).ForeColor = Color.Gray
 		End If
 		dfDouE = Math.Abs(dfDouE)
@@ -190,7 +190,7 @@ Public Class Form1
 			dfAtaEn = dfAtaC.ToString + "銭"
 		End If
 
-		Return dfPer + dfAtaE + dfAtaEn
+		Return dfSign + dfAtaE + dfAtaEn
 
 	End Function
 
