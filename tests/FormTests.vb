@@ -1,6 +1,6 @@
 Imports System.Text
 
-' One test a job of shared/jobs.md, then the rules that the compare rests on.
+' One test for each thing a user does, then the rules that the compare rests on.
 Public Class FormTests
 
 	Private Const ChosenB As String = "アムロジピン錠５ｍｇ「Ｂ」"
